@@ -16,6 +16,15 @@ Namespace My
         Private instance1 As ThreadSafeObjectProvider(Of Global.Microsoft.VisualBasic.ApplicationServices.User) = New ThreadSafeObjectProvider(Of Global.Microsoft.VisualBasic.ApplicationServices.User)
         Private instance2 As ThreadSafeObjectProvider(Of MyWindows) = New ThreadSafeObjectProvider(Of MyWindows)
         Private instance3 As ThreadSafeObjectProvider(Of Global.Microsoft.VisualBasic.Logging.Log) = New ThreadSafeObjectProvider(Of Global.Microsoft.VisualBasic.Logging.Log)
+        ''' <summary>
+        ''' The running WPF application, as the project's Application class.
+        ''' </summary>
+        <System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1811:AvoidUncalledPrivateCode")> _
+        Friend ReadOnly Property Application() As Application
+            Get
+                Return CType(Global.System.Windows.Application.Current, Application)
+            End Get
+        End Property
         <System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1811:AvoidUncalledPrivateCode")> _
         Friend ReadOnly Property Windows() As MyWindows
             Get
@@ -34,6 +43,30 @@ Namespace My
 
             <Global.System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1811:AvoidUncalledPrivateCode")> _
             <Global.System.ThreadStatic()> Private Shared m_GCnt As System.Collections.Hashtable
+
+            <Global.System.Diagnostics.DebuggerHidden()> _
+            Private Shared Function Create__Instance__(Of T As {New, Global.System.Windows.Window})(ByVal Instance As T) As T
+                If Instance IsNot Nothing Then
+                    Return Instance
+                End If
+                If m_GCnt Is Nothing Then
+                    m_GCnt = New Global.System.Collections.Hashtable()
+                ElseIf m_GCnt.ContainsKey(GetType(T)) Then
+                    ' The window's own constructor asked for My.Windows of its type again.
+                    Throw New Global.System.InvalidOperationException(String.Format("{0} is asked for while it is being created.", GetType(T).Name))
+                End If
+                m_GCnt.Add(GetType(T), Nothing)
+                Try
+                    Return New T()
+                Finally
+                    m_GCnt.Remove(GetType(T))
+                End Try
+            End Function
+
+            <Global.System.Diagnostics.DebuggerHidden()> _
+            Private Sub Dispose__Instance__(Of T As Global.System.Windows.Window)(ByRef instance As T)
+                instance = Nothing
+            End Sub
 
             <Global.System.ComponentModel.EditorBrowsable(Global.System.ComponentModel.EditorBrowsableState.Never)> _
             <Global.System.Diagnostics.DebuggerHidden()> _
