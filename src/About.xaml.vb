@@ -51,4 +51,8 @@ Partial Public Class About
         ' The clicked link text is passed unchanged as the argument to explorer.exe.
         System.Diagnostics.Process.Start("explorer.exe", e.LinkText)
     End Sub
+
+    Private Sub btnOk_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles btnOk.Click
+        Me.Close()
+    End Sub
 End Class
