@@ -42,24 +42,24 @@ Namespace My
 
 
             <Global.System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1811:AvoidUncalledPrivateCode")> _
-            <Global.System.ThreadStatic()> Private Shared m_GCnt As System.Collections.Hashtable
+            <Global.System.ThreadStatic()> Private Shared m_WindowsBeingCreated As System.Collections.Hashtable
 
             <Global.System.Diagnostics.DebuggerHidden()> _
             Private Shared Function Create__Instance__(Of T As {New, Global.System.Windows.Window})(ByVal Instance As T) As T
                 If Instance IsNot Nothing Then
                     Return Instance
                 End If
-                If m_GCnt Is Nothing Then
-                    m_GCnt = New Global.System.Collections.Hashtable()
-                ElseIf m_GCnt.ContainsKey(GetType(T)) Then
+                If m_WindowsBeingCreated Is Nothing Then
+                    m_WindowsBeingCreated = New Global.System.Collections.Hashtable()
+                ElseIf m_WindowsBeingCreated.ContainsKey(GetType(T)) Then
                     ' The window's own constructor asked for My.Windows of its type again.
                     Throw New Global.System.InvalidOperationException(String.Format("{0} is asked for while it is being created.", GetType(T).Name))
                 End If
-                m_GCnt.Add(GetType(T), Nothing)
+                m_WindowsBeingCreated.Add(GetType(T), Nothing)
                 Try
                     Return New T()
                 Finally
-                    m_GCnt.Remove(GetType(T))
+                    m_WindowsBeingCreated.Remove(GetType(T))
                 End Try
             End Function
 
