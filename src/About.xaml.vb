@@ -1,6 +1,5 @@
 Imports System.Windows.Forms
 Imports System.Windows.Input
-Imports System.Windows.Documents
 Imports System.IO
 Partial Public Class About
     ''' <summary>
@@ -27,9 +26,6 @@ Partial Public Class About
         LabelCompanyName.Content = My.Application.GetAssemblyInfo().CompanyName
 
         '------------------------------------------------------------------------------------------------
-
-        Dim asFlowDocument As New FlowDocument()
-
 
         rch.Text = My.Application.GetAssemblyInfo().Description
         rch.BackColor = System.Drawing.Color.White
